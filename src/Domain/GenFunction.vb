@@ -6,7 +6,7 @@ Namespace Cylaza.Mediware.CAS.Domain
         ''' </summary>
         Public Sub CheckSession()
             Dim ctx As HttpContext = HttpContext.Current
-            If ctx.Session Is Nothing OrElse Convert.ToString(ctx.Session("HoCode")) = "" Then
+            If Convert.ToString(ctx.Session("HoCode")) = "" Then
                 ctx.Response.Redirect("~/Login.aspx?ReturnUrl=" & HttpUtility.UrlEncode(ctx.Request.RawUrl), True)
             End If
         End Sub
