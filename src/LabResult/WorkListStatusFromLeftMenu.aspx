@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="WorkListStatusFromLeftMenu.aspx.vb"
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="WorkListStatusFromLeftMenu.aspx.vb"
     Inherits="LabResult_WorkListStatusFromLeftMenu" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
@@ -45,12 +45,12 @@
                         </td>
                         <td>
                             <input id="BTNshow" runat="server" style="font-size: 12px;
-                                    width: 8%; color: #2779aa; margin-left: 0px; width: 60px;" type="button" autocomplete="off"
+                                    color: #2779aa; margin-left: 0px; width: 60px;" type="button" autocomplete="off"
                                 value="Show" class="NewButton " onclick="" />
                         </td>
                         <td>
                             <input id="BTNClear" runat="server" style="font-size: 12px;
-                                    width: 8%; color: #2779aa; margin-left: 4px; width: 60px;" type="button" autocomplete="off"
+                                    color: #2779aa; margin-left: 4px; width: 60px;" type="button" autocomplete="off"
                                 value="Clear" class="NewButton " onclick="" />
                         </td>
                     </tr>
