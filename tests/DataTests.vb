@@ -17,8 +17,7 @@ Public Class DataTests
 
     <Fact>
     Public Sub BackDaysAreTheHeadOfficesParameterOrZero()
-        Dim ho As String = NewCode()
-        Exec("INSERT INTO lab_parameter (ho_code, back_days) VALUES (@ho, 7)", New NpgsqlParameter("ho", ho))
+        Dim ho As String = BackDays(7)
         Dim bll As New LabResultBLL
         Assert.Equal(7, bll.GetLabBackdaysParameter(ho))
         Assert.Equal(0, bll.GetLabBackdaysParameter(NewCode()))
@@ -27,10 +26,9 @@ Public Class DataTests
     <Fact>
     Public Sub ProcedureGroupsAreThoseOfTheModule()
         Dim m1 As String = NewCode(), m2 As String = NewCode(), g As String = NewCode().Substring(0, 8)
-        For Each grp In {Tuple.Create(g & "1", "Blood", m1), Tuple.Create(g & "2", "Urine", m1), Tuple.Create(g & "3", "Stool", m2)}
-            Exec("INSERT INTO procedure_group (pg_code, pgc_desc, module) VALUES (@pg, @desc, @module)",
-                 New NpgsqlParameter("pg", grp.Item1), New NpgsqlParameter("desc", grp.Item2), New NpgsqlParameter("module", grp.Item3))
-        Next
+        AddGroup(g & "1", "Blood", m1)
+        AddGroup(g & "2", "Urine", m1)
+        AddGroup(g & "3", "Stool", m2)
         Dim bll As New LabResultBLL
         Dim codes = Function(dt As DataTable) dt.Rows.Cast(Of DataRow)().Select(Function(r) r("PG_CODE").ToString()).Where(Function(c) c.StartsWith(g)).OrderBy(Function(c) c).ToArray()
         Assert.Equal({g & "1", g & "2"}, codes(bll.GetProcedureGroups(m1, "")))

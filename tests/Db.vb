@@ -17,6 +17,18 @@ Module Db
         End Using
     End Sub
 
+    ''' <summary>A new head office whose lab back-days parameter is the days given.</summary>
+    Function BackDays(days As Integer) As String
+        Dim ho As String = NewCode()
+        Exec("INSERT INTO lab_parameter (ho_code, back_days) VALUES (@ho, @days)", New NpgsqlParameter("ho", ho), New NpgsqlParameter("days", days))
+        Return ho
+    End Function
+
+    Sub AddGroup(pg As String, desc As String, moduleCode As String)
+        Exec("INSERT INTO procedure_group (pg_code, pgc_desc, module) VALUES (@pg, @desc, @module)",
+             New NpgsqlParameter("pg", pg), New NpgsqlParameter("desc", desc), New NpgsqlParameter("module", moduleCode))
+    End Sub
+
     ''' <summary>Adds one work-list test of outlet OUT1; columnValues alternate column name and value.</summary>
     Sub AddTest(ho As String, day As Date, worklistNo As String, ParamArray columnValues() As Object)
         Dim cols As String = "ho_code, outlet_code, worklist_date, tsc_worklistno"

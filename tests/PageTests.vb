@@ -8,12 +8,6 @@ Public Class PageTests
         Return day.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
     End Function
 
-    Private Function BackDays(days As Integer) As String
-        Dim ho As String = NewCode()
-        Exec("INSERT INTO lab_parameter (ho_code, back_days) VALUES (@ho, @days)", New NpgsqlParameter("ho", ho), New NpgsqlParameter("days", days))
-        Return ho
-    End Function
-
     <Fact>
     Public Sub WithoutASessionThePageSendsToTheSignIn()
         Dim response As HttpResponseMessage = New Browser(followRedirects:=False).Client.GetAsync(Browser.PagePath & "LAB").Result
@@ -30,10 +24,8 @@ Public Class PageTests
         AddTest(ho, Today, "W2", "result", "<b>high</b>", "bmc_ipop", "I", "tsc_entered", "Y", "tsc_checked", "Y")
         AddTest(ho, Today.AddDays(-3), "W1", "ptc_name", "Johnathan Smithsonian", "pdc_desc", "Complete Blood Count Panel",
                 "bmd_coll", New DateTime(2026, 3, 5, 14, 5, 0), "bmc_ipop", "O")
-        For Each grp In {Tuple.Create(pg & "U", "urine tests"), Tuple.Create(pg & "B", "BLOOD")}
-            Exec("INSERT INTO procedure_group (pg_code, pgc_desc, module) VALUES (@pg, @desc, @module)",
-                 New NpgsqlParameter("pg", grp.Item1), New NpgsqlParameter("desc", grp.Item2), New NpgsqlParameter("module", moduleCode))
-        Next
+        AddGroup(pg & "U", "urine tests", moduleCode)
+        AddGroup(pg & "B", "BLOOD", moduleCode)
         Dim page As New Browser
         page.Open(ho, moduleCode)
 
