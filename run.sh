@@ -6,7 +6,9 @@ cd "$(dirname "$0")"
 PORT=${PORT:-8080}
 
 # Packages a fresh machine lacks: Mono runs the tests and the site behind nginx, PostgreSQL holds the data.
+# npm installs the page's jQuery and date picker.
 packages="mono-complete mono-fastcgi-server4 nginx-light postgresql curl"
+command -v npm >/dev/null || packages="$packages npm"
 if ! dpkg -s $packages >/dev/null 2>&1; then
     apt-get update
     DEBIAN_FRONTEND=noninteractive apt-get install -y $packages
@@ -21,6 +23,12 @@ pgsql() { runuser -u postgres -- psql -qtAc "$1"; }
 PGPASSWORD=lab psql -q -h localhost -U lab -d lab -v ON_ERROR_STOP=1 -f src/App_Data/schema.sql
 
 dotnet build src/App.vbproj
+
+# jQuery and the date picker from package-lock.json, where the page's links find them.
+npm ci --no-audit --no-fund
+mkdir -p src/Scripts src/CSS
+cp node_modules/jquery/dist/jquery.min.js node_modules/jquery-datetimepicker/build/jquery.datetimepicker.full.min.js src/Scripts/
+cp node_modules/jquery-datetimepicker/build/jquery.datetimepicker.min.css src/CSS/jquery.datetimepicker.css
 
 # The site: the sign-in stand-in at ~/Login.aspx, the fastcgi Mono server (with stubs/vbnc on its
 # PATH) and nginx on 127.0.0.1:$PORT, all stopped on exit.

@@ -103,6 +103,20 @@ Public Class PageTests
     End Sub
 
     <Fact>
+    Public Sub TheIPOPAndStatusFiltersNarrowTheListAndComeBackToTheirButtons()
+        Dim ho As String = NewCode()
+        AddTest(ho, Today, "W1", "bmc_ipop", "I", "tsc_entered", "Y", "tsc_checked", "Y")
+        AddTest(ho, Today, "W2", "bmc_ipop", "I")
+        AddTest(ho, Today, "W3", "bmc_ipop", "O", "tsc_entered", "Y", "tsc_checked", "Y")
+        Dim page As New Browser
+        page.Open(ho)
+        page.PostBack("BTNshow", "hdnIPOPtype", "I", "hdnResultType", "VD")
+        Assert.Equal("W1", page.Listed())
+        Assert.Contains("FixActiveForIPOPALL('I');", page.Html)
+        Assert.Contains("FixActiveForStatus('VD');", page.Html)
+    End Sub
+
+    <Fact>
     Public Sub NoRowsShowTheNoDataCell()
         Dim page As New Browser
         page.Open(NewCode())

@@ -12,6 +12,10 @@
     <link href="../jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css" type="text/css" rel="stylesheet" />
     <link href="../CSS/jquery.datetimepicker.css" rel="stylesheet" type="text/css" />
     <link href="../CSS/jquery-DT-pagination.css" rel="stylesheet" type="text/css" />
+    <style type="text/css">.NewButton.Active, #divPagination a.Active { font-weight: bold; text-decoration: underline; }</style>
+    <script src="../Scripts/jquery.min.js" type="text/javascript"></script>
+    <script src="../Scripts/jquery.datetimepicker.full.min.js" type="text/javascript"></script>
+    <script src="../Scripts/WorkListStatusFromLeftMenu.js" type="text/javascript"></script>
 </head>
 <body>
     <form id="form1" runat="server">
@@ -42,6 +46,17 @@
                             <input type="text" id="txtPatientType" runat="server" style="" class="clsDictList" />
                             <input type="hidden" id="hdnSTRPatientType" runat="server" />
                             <input type="hidden" id="hdnPatientType" runat="server" />
+                        </td>
+                        <td>
+                            <input type="button" class="NewButton IPOPType" data-type="" value="ALL" />
+                            <input type="button" class="NewButton IPOPType" data-type="I" value="IP" />
+                            <input type="button" class="NewButton IPOPType" data-type="O" value="OP" />
+                        </td>
+                        <td>
+                            <input type="button" class="NewButton ResultType" data-type="" value="ALL" />
+                            <input type="button" class="NewButton ResultType" data-type="RP" value="RP" />
+                            <input type="button" class="NewButton ResultType" data-type="VP" value="VP" />
+                            <input type="button" class="NewButton ResultType" data-type="VD" value="VD" />
                         </td>
                         <td>
                             <input id="BTNshow" runat="server" style="font-size: 12px;
