@@ -312,6 +312,7 @@ Partial Public Class LabResult_WorkListStatusFromLeftMenu
                     cell.Style.Add("Width", "6%")
                     bodyRow.Cells.Add(cell)
 
+                    OPIP = ""
                     If Not IsDBNull(dr("BMC_IPOP")) Then
                         If dr("BMC_IPOP").ToString().Trim().ToUpper() = "O" Then
                             OPIP = "<div title='Out Patient' class='OP Legend LGShadow'>OP</div>"
@@ -357,6 +358,7 @@ Partial Public Class LabResult_WorkListStatusFromLeftMenu
                         StrColor = ColorTranslator.ToHtml(ColorTranslator.FromWin32(RGB(255, 255, 255))).ToString()
                     End If
 
+                    statusDiv = ""
                     If (Len(strStatus) > 0 And Len(strStatusName) > 0) Then
                         statusDiv = "<div style='background-color:" & StrColor & ";' title='" & strStatusName & "' class='Reserved Legend LGShadow'>" & strStatus & "</div>"
                     End If
