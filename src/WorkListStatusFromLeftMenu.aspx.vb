@@ -81,11 +81,7 @@ Partial Public Class LabResult_WorkListStatusFromLeftMenu
                 Dim intCount As Integer = 0
                 Dim OPIP As String = ""
                 Dim statusDiv As String = ""
-                Dim currSno As String = ""
-                Dim merged As Integer = 0
-                Dim prevSno As String = ""
                 Dim LabResultStatusTbl As New Table
-                Dim tr1 As New TableHeaderRow
 
                 LabResultStatusTbl.Attributes.Add("border", "0")
                 LabResultStatusTbl.Attributes.Add("Width", "100%")
@@ -209,11 +205,6 @@ Partial Public Class LabResult_WorkListStatusFromLeftMenu
                     cell = New TableCell
                     If Not IsDBNull(dr("smc_slno")) Then
                         cell.Text = HttpUtility.HtmlEncode(dr("smc_slno").ToString())
-
-                        If prevSno <> dr("smc_slno").ToString() Then
-                            prevSno = dr("smc_slno").ToString()
-                            merged = merged + 1
-                        End If
                     Else
                         cell.Text = ""
                     End If
@@ -444,7 +435,6 @@ Partial Public Class LabResult_WorkListStatusFromLeftMenu
             Dim chk As String = ""
             Dim classname As String = ""
 
-            Dim AllNurseStationCode As String = ""
             str = ""
             chk = ""
             classname = ""
@@ -455,7 +445,6 @@ Partial Public Class LabResult_WorkListStatusFromLeftMenu
 
             Dim _LabPG As New LabResultBLL
             dt = _LabPG.GetProcedureGroups(Request("Module"), "")
-            AllNurseStationCode = hdnNSCode.Value
             If dt.Rows.Count > 0 Then
                 str = "<span style=""line-height: 10px;margin-top: 0px;width: 269px;margin-left: 0px;"" class='DocSelTitle'><input type='checkbox' id='ChkAll' runat='server' style='float: left;margin-right: 20px;margin-top: -1px;margin-left: 15px;'/>Change Procedure Groups</span> <img id='imgNurseClose' src='../Img/whiteclose.png' title='Close' class='BoxClose' style='background: rgb(100, 93, 93);width: 20px;height: 20px;margin-right: 6px;margin-top:-4px;opacity: 100;'><ul style='padding-top: 0px;'>"
                 For Each dr As DataRow In dt.Select("", "PGC_DESC")
