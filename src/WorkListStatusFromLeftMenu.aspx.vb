@@ -435,11 +435,6 @@ Partial Public Class LabResult_WorkListStatusFromLeftMenu
             Dim chk As String = ""
             Dim classname As String = ""
 
-            str = ""
-            chk = ""
-            classname = ""
-
-            dt.Clear()
             Dim inbrcr As Integer = 0
 
 
