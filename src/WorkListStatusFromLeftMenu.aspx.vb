@@ -74,9 +74,8 @@ Partial Public Class LabResult_WorkListStatusFromLeftMenu
             End If
 
             Dim dt As New DataTable
-            Dim objBLL As New LabResultBLL
             ' The trailing empty string is passed for the last query argument on every call.
-            dt = objBLL.GetLabResultStatusList(Session("HoCode"), Session("OutletCode"), idteFromDate, idteTodate, hdnWorkGroup.Value.Trim(), hdnIPOPtype.Value.Trim(), hdnResultType.Value.Trim(), hdnStatusDate.Value.Trim(), hdnNSCode.Value.Trim(), hdnPatientType.Value.Trim(), srchWorklistNo, srchSampleNo, srchpatientName, srchTest, srchBillNo, srchIPNo, "")
+            dt = _LabRBLL.GetLabResultStatusList(Session("HoCode"), Session("OutletCode"), idteFromDate, idteTodate, hdnWorkGroup.Value.Trim(), hdnIPOPtype.Value.Trim(), hdnResultType.Value.Trim(), hdnStatusDate.Value.Trim(), hdnNSCode.Value.Trim(), hdnPatientType.Value.Trim(), srchWorklistNo, srchSampleNo, srchpatientName, srchTest, srchBillNo, srchIPNo, "")
             If dt.Rows.Count > 0 Then
                 Dim intCount As Integer = 0
                 Dim OPIP As String = ""
@@ -438,8 +437,7 @@ Partial Public Class LabResult_WorkListStatusFromLeftMenu
             Dim inbrcr As Integer = 0
 
 
-            Dim _LabPG As New LabResultBLL
-            dt = _LabPG.GetProcedureGroups(Request("Module"), "")
+            dt = _LabRBLL.GetProcedureGroups(Request("Module"), "")
             If dt.Rows.Count > 0 Then
                 str = "<span style=""line-height: 10px;margin-top: 0px;width: 269px;margin-left: 0px;"" class='DocSelTitle'><input type='checkbox' id='ChkAll' runat='server' style='float: left;margin-right: 20px;margin-top: -1px;margin-left: 15px;'/>Change Procedure Groups</span> <img id='imgNurseClose' src='../Img/whiteclose.png' title='Close' class='BoxClose' style='background: rgb(100, 93, 93);width: 20px;height: 20px;margin-right: 6px;margin-top:-4px;opacity: 100;'><ul style='padding-top: 0px;'>"
                 For Each dr As DataRow In dt.Select("", "PGC_DESC")
