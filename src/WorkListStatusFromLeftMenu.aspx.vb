@@ -337,15 +337,15 @@ Partial Public Class LabResult_WorkListStatusFromLeftMenu
                         ' the colour survives. ToHtml gives hex for these unnamed colours:
                         ' RGB(209, 0, 139) becomes "#D1008B", RGB(5, 148, 204) becomes "#0594CC"
                         ' and RGB(255, 255, 255) becomes "#FFFFFF".
-                        StrColor = ColorTranslator.ToHtml(ColorTranslator.FromWin32(RGB(209, 0, 139))).ToString()
+                        StrColor = ColorTranslator.ToHtml(ColorTranslator.FromWin32(RGB(209, 0, 139)))
                     ElseIf (blnEntered = True And blnVerified = False) Then
                         strStatus = "VP"
                         strStatusName = "Verification Pending"
-                        StrColor = ColorTranslator.ToHtml(ColorTranslator.FromWin32(RGB(5, 148, 204))).ToString()
+                        StrColor = ColorTranslator.ToHtml(ColorTranslator.FromWin32(RGB(5, 148, 204)))
                     ElseIf (blnEntered = True And blnVerified = True) Then
                         strStatus = "VD"
                         strStatusName = "Verified"
-                        StrColor = ColorTranslator.ToHtml(ColorTranslator.FromWin32(RGB(255, 255, 255))).ToString()
+                        StrColor = ColorTranslator.ToHtml(ColorTranslator.FromWin32(RGB(255, 255, 255)))
                     End If
 
                     statusDiv = ""
