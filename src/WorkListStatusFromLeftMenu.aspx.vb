@@ -434,7 +434,7 @@ Partial Public Class LabResult_WorkListStatusFromLeftMenu
             Dim chk As String = ""
             Dim classname As String = ""
 
-            Dim inbrcr As Integer = 0
+            Dim intProcedureNo As Integer = 0
 
 
             dt = _LabRBLL.GetProcedureGroups(Request("Module"), "")
@@ -457,10 +457,10 @@ Partial Public Class LabResult_WorkListStatusFromLeftMenu
 
                     ' Checkbox ids are numbered from 1 in the sorted order, as chkProcedure1,
                     ' chkProcedure2 and so on.
-                    inbrcr = inbrcr + 1
+                    intProcedureNo = intProcedureNo + 1
                     ' PG_CODE is HTML-encoded into data-Nscode. The label is trimmed and put in
                     ' proper case before encoding.
-                    str = str & "<li data-Nscode=""" & HttpUtility.HtmlEncode(dr("PG_CODE").ToString()) & """><a href='#' " & classname & "><input type='checkbox' " & chk & " id=chkProcedure" & inbrcr.ToString() & " style='float: left;margin-right: 19px;top: 3px;'/>" & HttpUtility.HtmlEncode(Trim(StrConv(Trim(dr("PGC_DESC").ToString()), VbStrConv.ProperCase))) & "</a></li>"
+                    str = str & "<li data-Nscode=""" & HttpUtility.HtmlEncode(dr("PG_CODE").ToString()) & """><a href='#' " & classname & "><input type='checkbox' " & chk & " id=chkProcedure" & intProcedureNo.ToString() & " style='float: left;margin-right: 19px;top: 3px;'/>" & HttpUtility.HtmlEncode(Trim(StrConv(Trim(dr("PGC_DESC").ToString()), VbStrConv.ProperCase))) & "</a></li>"
                 Next
                 str = str & "</ul>"
                 str = str & "<input type='button' class='NewButton' id='btnNurseOk' value='Ok' runat='server' style='width: 55px;margin-left: 147px;margin-top: 5px;margin-bottom: 5px;'/>"
